@@ -23,6 +23,8 @@
 	Public CommonDialog1Save As System.Windows.Forms.SaveFileDialog
 	Public WithEvents MakeNetlist As System.Windows.Forms.Button
 	Public WithEvents Label1 As System.Windows.Forms.Label
+	Public WithEvents Text1 As System.Windows.Forms.TextBox
+	Public WithEvents Text2 As System.Windows.Forms.TextBox
 	'NOTE: The following procedure is required by the Windows Form Designer
 	'It can be modified using the Windows Form Designer.
 	'Do not modify it using the code editor.
@@ -35,6 +37,8 @@
         Me.CommonDialog1Save = New System.Windows.Forms.SaveFileDialog
         Me.MakeNetlist = New System.Windows.Forms.Button
         Me.Label1 = New System.Windows.Forms.Label
+        Me.Text1 = New System.Windows.Forms.TextBox
+        Me.Text2 = New System.Windows.Forms.TextBox
         Me.SaveFileDialog1 = New System.Windows.Forms.SaveFileDialog
         Me.SuspendLayout()
         '
@@ -107,6 +111,23 @@
         Me.Label1.TabIndex = 3
         Me.Label1.Text = "&Output Filename:"
         '
+        'Text1
+        '
+        Me.Text1.BackColor = System.Drawing.SystemColors.Window
+        Me.Text1.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.Text1.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.Text1.Location = New System.Drawing.Point(192, 14)
+        Me.Text1.Name = "Text1"
+        Me.Text1.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Text1.Size = New System.Drawing.Size(129, 19)
+        Me.Text1.TabIndex = 1
+        '
+        'Text2
+        '
+        Me.Text2.Name = "Text2"
+        Me.Text2.TabIndex = 2
+        Me.Text2.Visible = False
+        '
         'Form1
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 12.0!)
@@ -118,6 +139,8 @@
         Me.Controls.Add(Me.CancelButton_Renamed)
         Me.Controls.Add(Me.MakeNetlist)
         Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.Text1)
+        Me.Controls.Add(Me.Text2)
         Me.Cursor = System.Windows.Forms.Cursors.Default
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.Location = New System.Drawing.Point(3, 22)

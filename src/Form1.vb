@@ -20,8 +20,8 @@ Friend Class Form1
 		' WriteNet reads OptionP.
 		OptionSortNets = CBool(Check1.CheckState)
 		OptionP = CBool(Check2.CheckState)
-		filenameout = "Text1.Text"
-		filename2 = "Text2.Text"
+		filenameout = Text1.Text
+		filename2 = Text2.Text
 		Me.Close()
 		Main_Renamed(filenameout, filename2)
 	End Sub
