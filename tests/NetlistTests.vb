@@ -89,8 +89,12 @@ Public Class NetlistTests
 
     <Fact>
     Public Sub TooLongNamesAreCutAndWarned()
-        Dim lines As String() = Report("PART U1 P" & vbLf & "NET S A" & vbLf & "PIN U1 123456789 ABCDEFGHIJKLMNOPQR 4" & vbLf)
-        Assert.Contains("        U1              1234567 ABCDEFGHIJKLMNO Passive        P", lines)
+        Const Net As String = "PART U1 P" & vbLf & "NET S A" & vbLf
+        Dim lines As String() = Report(Net & "PIN U1 12345678 A 4" & vbLf)
+        Assert.Contains("        U1              1234567 A               Passive        P", lines)
+        Assert.Equal("W", exittypeval)
+        lines = Report(Net & "PIN U1 1 ABCDEFGHIJKLMNOP 4" & vbLf)
+        Assert.Contains("        U1              1       ABCDEFGHIJKLMNO Passive        P", lines)
         Assert.Equal("W", exittypeval)
     End Sub
 
