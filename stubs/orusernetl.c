@@ -82,18 +82,17 @@ static void readline(char *line)
 
 int InitNetDLL(char *source, char *dest, char *dest2, int hwnd)
 {
-	char line[1024];
+	char line[1024], path[1024];
 	FILE *in;
-	size_t end;
+	size_t start = strspn(source, " \t\""), end = strlen(source);
 	(void)dest2; (void)hwnd;
 	if (s.out) fclose(s.out);
 	free(s.parts); free(s.pins); free(s.nets);
 	memset(&s, 0, sizeof s);
-	source += strspn(source, " \t\"");
-	for (end = strlen(source); end > 0 && strchr(" \t\"", source[end - 1]); end--) ;
-	source[end] = 0;
-	if (!(in = fopen(source, "r"))) {
-		printf("Cannot read the design '%s': %s\r\n", source, strerror(errno));
+	while (end > start && strchr(" \t\"", source[end - 1])) end--;
+	snprintf(path, sizeof path, "%.*s", (int)(end - start), source + start);
+	if (!(in = fopen(path, "r"))) {
+		printf("Cannot read the design '%s': %s\r\n", path, strerror(errno));
 		return 1;
 	}
 	while (fgets(line, sizeof line, in)) readline(line);
