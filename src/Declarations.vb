@@ -247,7 +247,7 @@ Module Declarations
             'Loop thru all of the nets in the net table
             netid2 = 0
             ' Nets are addressed by index, so with 3 nets the loop visits 0, 1 and 2.
-            Do
+            Do While netid2 < numnets
 
                 'Make the net pointer point to this net
                 MakeNetCurrent(netid2)
@@ -273,7 +273,7 @@ Module Declarations
                 WriteNetEnding()
                 ' Advancing after WriteNetEnding keeps each net's ending next to its own pins.
                 netid2 = netid2 + 1
-            Loop While netid2 < numnets
+            Loop
 
             'Write the end of the entire report
             WriteNetListEnd()

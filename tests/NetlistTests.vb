@@ -21,7 +21,7 @@ Public Class NetlistTests
         WriteHeader()
         Dim netid As Integer = 0
         Dim numnets As Integer = GetNetCount()
-        Do
+        Do While netid < numnets
             MakeNetCurrent(netid)
             HandleNodeName()
             Dim pinid As Integer = FirstNetPin()
@@ -31,7 +31,7 @@ Public Class NetlistTests
             Loop
             WriteNetEnding()
             netid = netid + 1
-        Loop While netid < numnets
+        Loop
         WriteNetListEnd()
         NetDLLCleanup()
         Dim lines As String() = File.ReadAllText(dest).Split({vbCrLf}, StringSplitOptions.None)
@@ -66,6 +66,8 @@ Public Class NetlistTests
         Assert.Equal("        U1              14      VCC             Power          7400", lines(vcc + 1))
         Assert.Contains("[00002] X00002", lines)
         Assert.Equal("", exittypeval)
+        lines = Report("PART U1 7400" & vbLf)
+        Assert.Equal("  NODE  REFERENCE    PIN #   PIN NAME           PIN TYPE       PART VALUE", lines(lines.Length - 3))
     End Sub
 
     <Fact>
