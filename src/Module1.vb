@@ -14,7 +14,7 @@ Module Module1
 		Call WriteCrLf(0)
 		
 		' Each label is 15 characters wide so the PIN TYPE column stays aligned. WriteNet picks a
-		' label by the index from GetStandardSymbol(9).
+		' label by the index from GetStandardSymbol(PinType).
 		Call SetPinMap(0, "Input          ")
 		Call SetPinMap(1, "BiDirectional  ")
 		Call SetPinMap(2, "Output         ")
@@ -32,31 +32,31 @@ Module Module1
 		Call WriteCrLf(1)
 		Call WriteCrLf(1)
 		
-		Call CopySymbol(28, TempStr.Value)
+		Call CopySymbol(TitleString, TempStr.Value)
 		SpaceCount = PadSpaces(TempStr.Value, 46)
 		Call WriteString(1, TempStr.Value)
 		
 		Call WriteString(1, "Revised: ")
-		Call WriteSymbol(1, 26)
+		Call WriteSymbol(1, DateString_Renamed)
 		Call WriteCrLf(1)
 		
-		Call CopySymbol(25, TempStr.Value)
+		Call CopySymbol(DocumentNumber, TempStr.Value)
 		SpaceCount = PadSpaces(TempStr.Value, 46)
 		Call WriteString(1, TempStr.Value)
 		
 		Call WriteString(1, "Revision: ")
-		Call WriteSymbol(1, 27)
+		Call WriteSymbol(1, Revision)
 		Call WriteCrLf(1)
 		
-		Call WriteSymbol(1, 29)
+		Call WriteSymbol(1, Organization)
 		Call WriteCrLf(1)
-		Call WriteSymbol(1, 30)
+		Call WriteSymbol(1, AddressLine1)
 		Call WriteCrLf(1)
-		Call WriteSymbol(1, 31)
+		Call WriteSymbol(1, AddressLine2)
 		Call WriteCrLf(1)
-		Call WriteSymbol(1, 32)
+		Call WriteSymbol(1, AddressLine3)
 		Call WriteCrLf(1)
-		Call WriteSymbol(1, 33)
+		Call WriteSymbol(1, AddressLine4)
 		Call WriteCrLf(1)
 		
 		Call WriteCrLf(1)
@@ -82,16 +82,16 @@ Module Module1
 		
 		' Writes one line per instance until LoadInstance returns 0.
 		Do While LoadInstance() <> 0
-			Call CopySymbol(3, PartNum)
+			Call CopySymbol(ReferenceString, PartNum)
 			Call WriteString(1, PartNum)
 			Call WriteString(1, "   ")
 			
-			Call CopySymbol(7, TempStr)
+			Call CopySymbol(PartName, TempStr)
 			Call WriteString(1, TempStr)
 			Call WriteString(1, "   ")
 			
-			' The third column uses symbol 8 when it is non-empty and otherwise repeats symbol 7.
-			Call CopySymbol(8, TempStr2)
+			' The third column uses ModuleName when it is non-empty and otherwise repeats PartName.
+			Call CopySymbol(ModuleName, TempStr2)
 			Len = CLen(TempStr2)
 			If Len > 0 Then
 				Call WriteString(1, TempStr2)
@@ -118,28 +118,28 @@ Module Module1
 		Dim Prefix As Integer
 		
 		Call WriteString(1, "[")
-		Call WriteSymbol(1, 10)
+		Call WriteSymbol(1, NetNumber)
 		Call WriteString(1, "] ")
 		
-		Prefix = GetStandardSymbol(2)
+		Prefix = GetStandardSymbol(TypeCode)
 		
 		' An L prefix also resets the number width to 5. Prefixes other than L, P, S, N and U get
 		' only the bracketed part.
 		If Prefix = Asc("L") Then
-			Call WriteSymbol(1, 0)
+			Call WriteSymbol(1, SignalNameString)
 			Call SetNumberWidth(5)
 		End If
 		
 		If Prefix = Asc("P") Then
-			Call WriteSymbol(1, 0)
+			Call WriteSymbol(1, SignalNameString)
 		ElseIf Prefix = Asc("S") Then 
-			Call WriteSymbol(1, 0)
+			Call WriteSymbol(1, SignalNameString)
 		ElseIf Prefix = Asc("N") Then 
 			Call WriteString(1, "X")
-			Call WriteSymbol(1, 10)
+			Call WriteSymbol(1, NetNumber)
 		ElseIf Prefix = Asc("U") Then 
 			Call WriteString(1, "X")
-			Call WriteSymbol(1, 10)
+			Call WriteSymbol(1, NetNumber)
 		End If
 		
 		Call WriteCrLf(1)
@@ -155,12 +155,12 @@ Module Module1
 		Dim Prefix As Integer
 		
 		Call WriteString(1, "        ")
-		Call CopySymbol(3, TempStr2.Value)
+		Call CopySymbol(ReferenceString, TempStr2.Value)
 		SpaceCount = PadSpaces(TempStr2.Value, 9)
 		Call WriteString(1, TempStr2.Value)
 		
 		Call WriteString(1, "       ")
-		Call CopySymbol(4, TempStr3.Value)
+		Call CopySymbol(PinNumberString, TempStr3.Value)
 		' With OptionP off, Prefix is forced to 1, so the pin number is always written.
 		If OptionP Then
 			Prefix = SymbolInCharSet(TempStr3.Value)
@@ -172,41 +172,41 @@ Module Module1
 			Call WriteString(1, "        ")
 		Else
 			SpaceCount = PadSpaces(TempStr3.Value, 7)
-			SymLen = SymbolLength(4)
+			SymLen = SymbolLength(PinNumberString)
 			' The warning goes only to stream 0. The report still gets the truncated 7-character
 			' field.
 			If SymLen > 7 Then
 				Call WriteString(0, "WARNING: Name is too long '")
-				Call WriteSymbol(0, 4)
+				Call WriteSymbol(0, PinNumberString)
 				Call WriteString(0, "', truncated to ")
 				Call WriteString(0, TempStr3.Value)
 				Call WriteCrLf(0)
 				
-				Call SetSymbol(99, "W")
+				Call SetSymbol(ExitType, "W")
 			End If
 			Call WriteString(1, TempStr3.Value)
 			Call WriteString(1, " ")
 		End If
 		
-		Call CopySymbol(5, TempStr.Value)
+		Call CopySymbol(PinNameString, TempStr.Value)
 		SpaceCount = PadSpaces(TempStr.Value, 15)
-		SymLen = SymbolLength(5)
+		SymLen = SymbolLength(PinNameString)
 		If SymLen > 15 Then
 			Call WriteString(0, "WARNING: Name is too long '")
-			Call WriteSymbol(0, 5)
+			Call WriteSymbol(0, PinNameString)
 			Call WriteString(0, "', truncated to ")
 			Call WriteString(0, TempStr.Value)
 			Call WriteCrLf(0)
 			
-			Call SetSymbol(99, "W")
+			Call SetSymbol(ExitType, "W")
 		End If
 		Call WriteString(1, TempStr.Value)
 		Call WriteString(1, " ")
 		
-		Prefix = GetStandardSymbol(9)
+		Prefix = GetStandardSymbol(PinType)
 		SpaceCount = WriteMap(1, Prefix)
 		
-		Call WriteSymbol(1, 7)
+		Call WriteSymbol(1, PartName)
 		Call WriteCrLf(1)
 		
 	End Sub
