@@ -6,7 +6,6 @@ Module Module1
 	Public OptionP As Boolean
 	
 	Sub Initialize()
-		Dim SpaceCount As Integer
 		Dim TempStr As New VB6.FixedLengthString(255)
 		
 		' Stream 0 gets progress lines and warnings, and stream 1 gets the report text.
@@ -33,7 +32,7 @@ Module Module1
 		Call WriteCrLf(1)
 		
 		Call CopySymbol(TitleString, TempStr.Value)
-		SpaceCount = PadSpaces(TempStr.Value, 46)
+		Call PadSpaces(TempStr.Value, 46)
 		Call WriteString(1, TempStr.Value)
 		
 		Call WriteString(1, "Revised: ")
@@ -41,7 +40,7 @@ Module Module1
 		Call WriteCrLf(1)
 		
 		Call CopySymbol(DocumentNumber, TempStr.Value)
-		SpaceCount = PadSpaces(TempStr.Value, 46)
+		Call PadSpaces(TempStr.Value, 46)
 		Call WriteString(1, TempStr.Value)
 		
 		Call WriteString(1, "Revision: ")
@@ -74,7 +73,6 @@ Module Module1
 		Dim PartNum As String = New String(Chr(0), 255)
 		Dim TempStr2 As String
 		
-		Dim Len As Integer
 		TempStr2 = New String(Chr(0), 255)
 		
 		Call WriteString(1, "<<< Component List >>>")
@@ -92,8 +90,7 @@ Module Module1
 			
 			' The third column uses ModuleName when it is non-empty and otherwise repeats PartName.
 			Call CopySymbol(ModuleName, TempStr2)
-			Len = CLen(TempStr2)
-			If Len > 0 Then
+			If CLen(TempStr2) > 0 Then
 				Call WriteString(1, TempStr2)
 			Else
 				Call WriteString(1, TempStr)
@@ -148,7 +145,6 @@ Module Module1
 	
 	Sub WriteNet()
 		
-		Dim SpaceCount As Integer
 		Dim SymLen As Integer
 		Dim TempStr As New VB6.FixedLengthString(255)
 		Dim TempStr2, TempStr3 As New VB6.FixedLengthString(255)
@@ -156,7 +152,7 @@ Module Module1
 		
 		Call WriteString(1, "        ")
 		Call CopySymbol(ReferenceString, TempStr2.Value)
-		SpaceCount = PadSpaces(TempStr2.Value, 9)
+		Call PadSpaces(TempStr2.Value, 9)
 		Call WriteString(1, TempStr2.Value)
 		
 		Call WriteString(1, "       ")
@@ -171,7 +167,7 @@ Module Module1
 		If Prefix = 0 Then
 			Call WriteString(1, "        ")
 		Else
-			SpaceCount = PadSpaces(TempStr3.Value, 7)
+			Call PadSpaces(TempStr3.Value, 7)
 			SymLen = SymbolLength(PinNumberString)
 			' The warning goes only to stream 0. The report still gets the truncated 7-character
 			' field.
@@ -189,7 +185,7 @@ Module Module1
 		End If
 		
 		Call CopySymbol(PinNameString, TempStr.Value)
-		SpaceCount = PadSpaces(TempStr.Value, 15)
+		Call PadSpaces(TempStr.Value, 15)
 		SymLen = SymbolLength(PinNameString)
 		If SymLen > 15 Then
 			Call WriteString(0, "WARNING: Name is too long '")
@@ -204,7 +200,7 @@ Module Module1
 		Call WriteString(1, " ")
 		
 		Prefix = GetStandardSymbol(PinType)
-		SpaceCount = WriteMap(1, Prefix)
+		Call WriteMap(1, Prefix)
 		
 		Call WriteSymbol(1, PartName)
 		Call WriteCrLf(1)
