@@ -70,7 +70,7 @@ Module Module1
 	Sub WriteHeader()
 		
 		Dim TempStr As String = New String(Chr(0), 255)
-		Dim PartNum As String = New String(Chr(0), 255)
+		Dim RefDes As String = New String(Chr(0), 255)
 		Dim TempStr2 As String
 		
 		TempStr2 = New String(Chr(0), 255)
@@ -80,8 +80,8 @@ Module Module1
 		
 		' Writes one line per instance until LoadInstance returns 0.
 		Do While LoadInstance() <> 0
-			Call CopySymbol(ReferenceString, PartNum)
-			Call WriteString(1, PartNum)
+			Call CopySymbol(ReferenceString, RefDes)
+			Call WriteString(1, RefDes)
 			Call WriteString(1, "   ")
 			
 			Call CopySymbol(PartName, TempStr)
